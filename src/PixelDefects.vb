@@ -602,7 +602,7 @@ Public Class PixelDefects
     ''' </summary>
     <TSTestParameter(True), Browsable(True), _
 Editor(GetType(UserClassificationPixelDefectEditor), GetType(UITypeEditor)), _
-TypeConverter(GetType(MelroLia.TSEngine.UserDefectClassification.UserClassificationExpandableObjectConverter)), _
+TypeConverter(GetType(UserClassificationExpandableObjectConverter)), _
 Description("Select the user classification form")> _
     Public Overrides Property UserClassification() As String
         Get
