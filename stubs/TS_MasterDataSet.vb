@@ -34,15 +34,13 @@ Namespace MelroLia.TSEngine
         End Property
 
         ''' <summary>
-        ''' Long parameters by key; ParameterBinary may be null.
+        ''' What the typed tables share: their row count and their rows by index.
         ''' </summary>
-        Public Class LongParameterDataTable
+        Public MustInherit Class TypedDataTable(Of TRow As DataRow)
             Inherits DataTable
 
-            Public Sub New()
-                MyBase.New("LongParameter")
-                Columns.Add("Key", GetType(String))
-                Columns.Add("ParameterBinary", GetType(Byte()))
+            Protected Sub New(ByVal tableName As String)
+                MyBase.New(tableName)
             End Sub
 
             Public ReadOnly Property Count() As Integer
@@ -51,15 +49,28 @@ Namespace MelroLia.TSEngine
                 End Get
             End Property
 
-            Default Public ReadOnly Property Item(ByVal index As Integer) As LongParameterRow
+            Default Public ReadOnly Property Item(ByVal index As Integer) As TRow
                 Get
-                    Return DirectCast(Rows(index), LongParameterRow)
+                    Return DirectCast(Rows(index), TRow)
                 End Get
             End Property
 
             Protected Overrides Function GetRowType() As Type
-                Return GetType(LongParameterRow)
+                Return GetType(TRow)
             End Function
+        End Class
+
+        ''' <summary>
+        ''' Long parameters by key; ParameterBinary may be null.
+        ''' </summary>
+        Public Class LongParameterDataTable
+            Inherits TypedDataTable(Of LongParameterRow)
+
+            Public Sub New()
+                MyBase.New("LongParameter")
+                Columns.Add("Key", GetType(String))
+                Columns.Add("ParameterBinary", GetType(Byte()))
+            End Sub
 
             Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
                 Return New LongParameterRow(builder)
@@ -88,29 +99,13 @@ Namespace MelroLia.TSEngine
         ''' The names users give to defects, by ID.
         ''' </summary>
         Public Class UserDefectNamesDataTable
-            Inherits DataTable
+            Inherits TypedDataTable(Of UserDefectNamesRow)
 
             Public Sub New()
                 MyBase.New("UserDefectNames")
                 Columns.Add("ID", GetType(Integer))
                 Columns.Add("DefectName", GetType(String))
             End Sub
-
-            Public ReadOnly Property Count() As Integer
-                Get
-                    Return Rows.Count
-                End Get
-            End Property
-
-            Default Public ReadOnly Property Item(ByVal index As Integer) As UserDefectNamesRow
-                Get
-                    Return DirectCast(Rows(index), UserDefectNamesRow)
-                End Get
-            End Property
-
-            Protected Overrides Function GetRowType() As Type
-                Return GetType(UserDefectNamesRow)
-            End Function
 
             Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
                 Return New UserDefectNamesRow(builder)
@@ -143,11 +138,7 @@ Namespace MelroLia.TSEngine.TS_MasterDataSetTableAdapters
         ''' The LongParameter rows whose Key equals key.
         ''' </summary>
         Public Function GetDataByKey(ByVal key As String) As TS_MasterDataSet.LongParameterDataTable
-            Dim table As New TS_MasterDataSet.LongParameterDataTable()
-            For Each row As DataRow In MasterData.Read().LongParameter.Rows
-                If Object.Equals(row("Key"), key) Then table.ImportRow(row)
-            Next
-            Return table
+            Return MasterData.Matching(New TS_MasterDataSet.LongParameterDataTable(), "Key", key)
         End Function
 
     End Class
@@ -158,11 +149,7 @@ Namespace MelroLia.TSEngine.TS_MasterDataSetTableAdapters
         ''' The UserDefectNames rows with that ID.
         ''' </summary>
         Public Function GetDataByID(ByVal id As Integer) As TS_MasterDataSet.UserDefectNamesDataTable
-            Dim table As New TS_MasterDataSet.UserDefectNamesDataTable()
-            For Each row As DataRow In MasterData.Read().UserDefectNames.Rows
-                If Object.Equals(row("ID"), id) Then table.ImportRow(row)
-            Next
-            Return table
+            Return MasterData.Matching(New TS_MasterDataSet.UserDefectNamesDataTable(), "ID", id)
         End Function
 
     End Class
@@ -170,12 +157,16 @@ Namespace MelroLia.TSEngine.TS_MasterDataSetTableAdapters
     Friend Module MasterData
 
         ''' <summary>
-        ''' The master data in the file that DBSettings names; empty when there is no such file.
+        ''' Fills found with the rows of its table in the master data file that DBSettings names
+        ''' whose column holds value; leaves it empty when there is no such file.
         ''' </summary>
-        Friend Function Read() As TS_MasterDataSet
+        Friend Function Matching(Of T As DataTable)(ByVal found As T, ByVal column As String, ByVal value As Object) As T
             Dim data As New TS_MasterDataSet()
             If File.Exists(TSEngineModule.DBSettings) Then data.ReadXml(TSEngineModule.DBSettings)
-            Return data
+            For Each row As DataRow In data.Tables(found.TableName).Rows
+                If Object.Equals(row(column), value) Then found.ImportRow(row)
+            Next
+            Return found
         End Function
 
     End Module
