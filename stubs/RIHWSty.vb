@@ -1,8 +1,6 @@
 ' Stand-in for the hardware licence key. No key is present here, so the check always refuses:
 ' no setting, date, file or argument lets it pass.
 
-Imports RadiantCommon20
-
 Namespace RIHWSty
 
     Public Class STYClass

@@ -1,8 +1,6 @@
 ' Small working replacement for the vendor's common library RadiantCommon20: only the types
 ' and members that the tests use. The vendor's library is not part of this project.
 
-Imports System.Drawing
-
 Namespace RadiantCommon20
 
     Public Class DefectEnumBase

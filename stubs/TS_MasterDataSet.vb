@@ -2,9 +2,6 @@
 ' tables that the tests read, and table adapters that read it from the file that
 ' TSEngineModule.DBSettings names instead of the engine's database.
 
-Imports System.Data
-Imports System.IO
-
 Namespace MelroLia.TSEngine
 
     Public Class TS_MasterDataSet

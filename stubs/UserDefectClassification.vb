@@ -1,8 +1,6 @@
 ' Stand-in for the test engine's user defect classification (host program): the stored
 ' classification form and the drop-down control in which a user chooses one by its key.
 
-Imports System.Windows.Forms
-
 Namespace MelroLia.TSEngine.UserDefectClassification
 
     ''' <summary>

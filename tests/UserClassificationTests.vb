@@ -1,9 +1,3 @@
-Imports System.ComponentModel.Design
-Imports System.IO
-Imports System.Runtime.Serialization.Formatters.Binary
-Imports System.Windows.Forms
-Imports System.Windows.Forms.Design
-
 ''' <summary>
 ''' Choosing the user classification form in the grid, and the lookups that name defects and say
 ''' which are reported from the form stored in the engine's master data.
