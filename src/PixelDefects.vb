@@ -207,7 +207,6 @@ Public Class UserClassificationExpandableObjectConverter
     Public Overrides Function ConvertTo(ByVal context As ITypeDescriptorContext, ByVal culture As Globalization.CultureInfo, ByVal value As Object, ByVal destinationType As Type) As Object
         ' An editor instance is always shown as an empty string in the grid.
         If GetType(String) Is destinationType AndAlso TypeOf value Is UserClassificationPixelDefectEditor Then
-            Dim re As UserClassificationPixelDefectEditor = DirectCast(value, UserClassificationPixelDefectEditor)
             Return String.Empty
         End If
         Return MyBase.ConvertTo(context, culture, value, destinationType)
