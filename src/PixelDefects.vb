@@ -91,7 +91,7 @@ Imports System.Collections.Generic
         Dim rec() As Byte = nameTable(0).ParameterBinary
 
         Dim ms As MemoryStream = New MemoryStream(rec)
-        Dim ucs As UserClassifications = New UserClassifications
+        Dim ucs As UserClassifications
         ' The stored blob is a BinaryFormatter image of UserClassifications, so it only
         ' deserializes while that type's serialized shape still matches what was written.
         Using ms
@@ -125,7 +125,7 @@ Imports System.Collections.Generic
             Dim rec() As Byte = nameTable(0).ParameterBinary
 
             Dim ms As MemoryStream = New MemoryStream(rec)
-            Dim ucs As UserClassifications = New UserClassifications
+            Dim ucs As UserClassifications
             Using ms
                 Dim binaryFmt As IFormatter = New BinaryFormatter
                 ucs = DirectCast(binaryFmt.Deserialize(ms), UserClassifications)
