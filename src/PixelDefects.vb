@@ -83,12 +83,12 @@ Imports System.Collections.Generic
 
     Public Shared Sub SetUserDefectName(ByVal key As String, ByVal defect As DefectBase)
 
-        Dim nameTable As TS_MasterDataSet.LongParameterDataTable = New TS_MasterDataSetTableAdapters.LongParameterTableAdapter().GetDataByKey(key)
+        Dim parameterTable As TS_MasterDataSet.LongParameterDataTable = New TS_MasterDataSetTableAdapters.LongParameterTableAdapter().GetDataByKey(key)
 
-        If nameTable.Count <= 0 Then Return ' No information
-        If nameTable(0).IsParameterBinaryNull() Then Return
+        If parameterTable.Count <= 0 Then Return ' No information
+        If parameterTable(0).IsParameterBinaryNull() Then Return
 
-        Dim rec() As Byte = nameTable(0).ParameterBinary
+        Dim rec() As Byte = parameterTable(0).ParameterBinary
 
         Dim ms As MemoryStream = New MemoryStream(rec)
         Dim ucs As UserClassifications
@@ -115,14 +115,14 @@ Imports System.Collections.Generic
 
     Public Shared ReadOnly Property Report(ByVal key As String, ByVal defect As DefectBase) As Boolean
         Get
-            Dim nameTable As TS_MasterDataSet.LongParameterDataTable = New TS_MasterDataSetTableAdapters.LongParameterTableAdapter().GetDataByKey(key)
+            Dim parameterTable As TS_MasterDataSet.LongParameterDataTable = New TS_MasterDataSetTableAdapters.LongParameterTableAdapter().GetDataByKey(key)
 
             ' With no stored row, or a null binary, every defect type is reported. Callers get
             ' True rather than an error when nothing is configured.
-            If nameTable.Count <= 0 Then Return True ' No information
-            If nameTable(0).IsParameterBinaryNull() Then Return True
+            If parameterTable.Count <= 0 Then Return True ' No information
+            If parameterTable(0).IsParameterBinaryNull() Then Return True
 
-            Dim rec() As Byte = nameTable(0).ParameterBinary
+            Dim rec() As Byte = parameterTable(0).ParameterBinary
 
             Dim ms As MemoryStream = New MemoryStream(rec)
             Dim ucs As UserClassifications
